@@ -1,0 +1,747 @@
+Imports System.Text
+Imports System.Threading
+Imports System.IO
+Imports System.Security.Cryptography
+Imports GrapeCity.Win.Editors
+Imports TXTextControl
+Imports VT_LIB
+Imports Microsoft.AspNet.SignalR
+Imports Microsoft.AspNet.SignalR.Client
+Imports System.Runtime.InteropServices
+Imports OpenQA.Selenium
+Imports OpenQA.Selenium.Chrome
+
+Partial Public Class FormMain
+    Inherits System.Windows.Forms.Form
+
+
+#Region "Member"
+
+
+    Private formmsgp As FormMsg
+
+    Private vhashp As VHash
+    'ドキュメント関係
+    Public gdirty As Boolean
+    Public dfilename As String
+
+    Private hash As String
+    Private randomval As Random
+    '検索タイマーが0で、録音中かつ録音中の外部ファイルが出来ている の場合検索開始
+    Private service As ChromeDriverService
+    Private webDriver As IWebDriver
+    Private hubConnection As HubConnection
+    Private myHub As IHubProxy
+    Private _dispather As System.Windows.Threading.Dispatcher
+    Private _dispather2 As System.Windows.Threading.Dispatcher
+
+    Private usernamep As String
+    Private ivdatap As String
+
+    Private Const WM_MyHotkeyId1 As Integer = &H401
+
+    Private TSNum As System.Windows.Forms.ToolStripControlHost
+
+    Private wflgcheck As Integer
+    Private ggcpretextheight As Integer
+
+#End Region
+
+    ''' <summary>
+    ''' Rates the input volume from a recorded WAVE file and colours the level indicator. Any error
+    ''' leaves the indicator as it was, because the handler just exits.
+    ''' </summary>
+    Public Sub wave_read(filename As String)
+        'レベルメータ用
+        On Error GoTo wave_read_ErrHandler
+        Dim fghsize As Integer
+        Dim fspeed As Integer
+        Dim fileSize As Integer, i As Integer, read As Integer
+        Dim readsize As Integer
+
+        Dim filesizer As System.IO.FileStream
+        Dim fNowReading As Integer
+
+        Dim fb(3), fb2(3), fb3(3), fb4(3), fb5(3), fb6(1), fb7(1), fb8(3), fb9(3) As Byte
+        Dim fb10(1), fb11(1), fb12(1), fb13(3), fb14(3), fb15(3) As Byte
+        Dim fData() As Byte
+        Dim fdata2(), fdata4() As Double
+        Dim fpokedata As Double, dedata As Double
+        Dim fdebugp As Double, fdebugp2 As Double, fdebugp3 As Double
+
+        filesizer = New FileStream(filename, FileMode.Open, FileAccess.Read)
+        fileSize = CType(filesizer.Length, Integer)
+        '<--Start 2019/12/23
+        ReDim fData(fileSize - 1)
+        '<--End 2019/12/23
+        fNowReading = fileSize
+
+
+        read = 0
+        fNowReading = 0
+
+
+        ' Reads the WAVE header field by field in file order: RIFF id, RIFF size, WAVE id, fmt id,
+        ' fmt size, then format tag, channels, sample rate, byte rate, block align and bits per
+        ' sample. The second argument is the buffer offset, not a file position; the stream
+        ' advances by itself.
+        readsize = filesizer.Read(fb, read, 4)
+        readsize = filesizer.Read(fb2, read, 4)
+        readsize = filesizer.Read(fb3, read, 4)
+        readsize = filesizer.Read(fb4, read, 4)
+        readsize = filesizer.Read(fb5, read, 4)
+        readsize = filesizer.Read(fb6, read, 2)
+        readsize = filesizer.Read(fb7, read, 2)
+        readsize = filesizer.Read(fb8, read, 4)
+        readsize = filesizer.Read(fb9, read, 4)
+        readsize = filesizer.Read(fb10, read, 2)
+        readsize = filesizer.Read(fb11, read, 2)
+        ' A 16-byte fmt chunk ends here. An 18-byte one has a 2-byte extension size, which must be
+        ' read so the next read lands on the following chunk id.
+        If (BitConverter.ToInt32(fb5, 0) = 18) Then
+            filesizer.Read(fb12, read, 2)
+        End If
+
+        readsize = filesizer.Read(fb13, read, 4)
+        readsize = filesizer.Read(fb14, read, 4)
+
+        fghsize = BitConverter.ToInt32(fb14, 0)
+
+        ' If a fact chunk comes before the data chunk, its 4-byte body is skipped and the next
+        ' chunk id and size are read, so fghsize still ends up as the data size.
+        If (System.Text.Encoding.GetEncoding(932).GetString(fb13) = "fact") Then
+            readsize = filesizer.Read(fb15, read, 4)
+            readsize = filesizer.Read(fb13, read, 4)
+            readsize = filesizer.Read(fb14, read, 4)
+
+            fghsize = BitConverter.ToInt32(fb14, 0)
+        End If
+
+        '<--Start 2019/12/23
+        fspeed = CType(fghsize / 2, Integer)
+        ReDim fdata2(fspeed) 'データ部
+        '<--End 2019/12/23
+
+        ReDim fdata4(fspeed)
+
+        ReDim fb3(1)
+
+        fpokedata = 0
+        For i = 0 To fspeed - 1
+            readsize = filesizer.Read(fb3, read, 2)
+            fdata2(i) = BitConverter.ToInt16(fb3, 0)
+            ' The sum of squares is kept in a Double because one Int16 square can reach about 1.07
+            ' billion, so an Integer sum would overflow after a few samples.
+            fpokedata += fdata2(i) * fdata2(i)
+            fdata4(i) = 0!
+        Next i
+
+        ' If fspeed is 0 this is 0/0, which gives NaN. No band below matches NaN, so the Else
+        ' label is shown.
+        dedata = fpokedata / fspeed
+
+        fdebugp = Math.Sqrt(dedata)
+
+        fdebugp2 = Math.Log10(fdebugp)
+        ' The level is log10(RMS) scaled so that an RMS of 5000 gives 100. For example, RMS 10
+        ' gives about 27 (blue), RMS 100 about 54 (teal) and RMS 1000 about 81 (green). Silence
+        ' gives an RMS of 0, Log10 returns negative infinity, and the Else branch applies.
+        fdebugp3 = (fdebugp2 / Math.Log10(5000)) * 100
+
+
+        If fdebugp3 < 20 And fdebugp3 > 0 Then
+            TSTBPreLebelColor.BackColor = Color.Magenta
+            TSTBPreLebelWord.ForeColor = Color.Magenta
+            TSTBPreLebelWord.Text = "ﾃﾞﾊﾞｲｽ反応なし"
+        ElseIf fdebugp3 < 50 And fdebugp3 >= 20 Then
+            TSTBPreLebelColor.BackColor = Color.Blue
+            TSTBPreLebelWord.ForeColor = Color.Blue
+            TSTBPreLebelWord.Text = "小さ過ぎます"
+        ElseIf fdebugp3 < 70 And fdebugp3 >= 50 Then
+            TSTBPreLebelColor.BackColor = Color.Teal
+            TSTBPreLebelWord.ForeColor = Color.Teal
+            TSTBPreLebelWord.Text = "やや小さい"
+        ElseIf fdebugp3 < 110 And fdebugp3 >= 70 Then
+            TSTBPreLebelColor.BackColor = Color.Green
+            TSTBPreLebelWord.ForeColor = Color.Green
+            TSTBPreLebelWord.Text = "適した音量"
+        ElseIf fdebugp3 < 130 And fdebugp3 >= 110 Then
+            TSTBPreLebelColor.BackColor = Color.Orange
+            TSTBPreLebelWord.ForeColor = Color.Orange
+            TSTBPreLebelWord.Text = "やや大きい"
+        ElseIf fdebugp3 > 130 Then
+            TSTBPreLebelColor.BackColor = Color.Red
+            TSTBPreLebelWord.ForeColor = Color.Red
+            TSTBPreLebelWord.Text = "大き過ぎます"
+        Else
+            TSTBPreLebelColor.BackColor = Color.White
+            TSTBPreLebelWord.ForeColor = Color.Black
+            TSTBPreLebelWord.Text = "状態の目安"
+        End If
+        filesizer.Close()
+
+        Exit Sub
+
+wave_read_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TSMenuItemUndo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMenuItemUndo.Click
+        editundo()
+    End Sub
+
+    Private Sub TSMenuItemRedo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMenuItemRedo.Click
+        editredo()
+    End Sub
+
+    Private Sub TSMenuItemCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMenuItemCut.Click
+        editcut()
+    End Sub
+
+    Private Sub TSMenuItemCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMenuItemCopy.Click
+        editcopy()
+    End Sub
+
+    Private Sub TSMenuItemPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMenuItemPaste.Click
+        editpaste()
+    End Sub
+
+    Private Sub TSMenuItemDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMenuItemDelete.Click
+        editdelete()
+    End Sub
+
+    Private Sub editallselect()
+        On Error GoTo editallselect_ErrHandler
+
+        TextControl.SelectAll()
+
+        Exit Sub
+
+editallselect_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TSMenuItemAllSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMenuItemAllSelect.Click
+        editallselect()
+    End Sub
+
+#Region " Public Functions "
+
+    ' Can we copy something to the clipboard?
+    Public ReadOnly Property CanCopy() As Boolean
+        Get
+            ' _TextControl is the field VB creates behind the WithEvents TextControl, so these
+            ' properties read the same control.
+            Return _TextControl.CanCopy
+        End Get
+    End Property
+
+    ' Can we paste something from the clipboard?
+    Public ReadOnly Property CanPaste() As Boolean
+        Get
+            Return _TextControl.CanPaste
+        End Get
+    End Property
+
+    ' Can we call the Undo method?
+    Public ReadOnly Property CanUndo() As Boolean
+        Get
+            Return _TextControl.CanUndo
+        End Get
+    End Property
+
+    ' Can we call the Redo method?
+    Public ReadOnly Property CanRedo() As Boolean
+        Get
+            Return _TextControl.CanRedo
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Cut and delete need a selection, so they follow CanCopy.
+    ''' </summary>
+    Public Sub EnableToolbarButtons()
+        ' Edit Undo/Redo
+        TSMenuItemUndo.Enabled = Me.CanUndo
+        TSMenuItemRedo.Enabled = Me.CanRedo
+
+        ' cut, copy, paste and delete
+        TSMenuItemCut.Enabled = Me.CanCopy
+        TSMenuItemCopy.Enabled = Me.CanCopy
+        TSMenuItemPaste.Enabled = Me.CanPaste
+        TSMenuItemDelete.Enabled = Me.CanCopy
+    End Sub
+
+#End Region
+
+    Private Sub TextControl_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextControl.Changed
+
+        On Error GoTo TextChanged_ErrHandler
+
+        EnableToolbarButtons()
+
+        If TextControl.Text = "" Then
+            TSMenuItemAllSelect.Enabled = False
+        Else
+            TSMenuItemAllSelect.Enabled = True
+        End If
+
+        Dim kazu As String = TextControl.Text()
+        If kazu.Length = 0 Then
+            Exit Sub
+        End If
+        If gdirty = True Then
+            Exit Sub
+        End If
+        gdirty = True
+        ' The title is rewritten only when gdirty goes from False to True, because later changes
+        ' return early above. An empty document never sets gdirty.
+        Me.Text = "Voice Code" & " [" & dfilename & "]" & "*" & " --norrirex"
+
+        Exit Sub
+
+TextChanged_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TextControl_GotFocus(sender As Object, e As EventArgs) Handles TextControl.GotFocus
+        'nop
+        On Error GoTo TextGotFocus_ErrHandler
+
+        EnableToolbarButtons()
+
+        If TextControl.Text = "" Then
+            TSMenuItemAllSelect.Enabled = False
+        Else
+            TSMenuItemAllSelect.Enabled = True
+        End If
+
+        Exit Sub
+
+TextGotFocus_ErrHandler:
+        Exit Sub
+    End Sub
+
+
+    Private Sub TextControl_InputPositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextControl.InputPositionChanged
+        'nop
+        On Error GoTo TextControl_InputPositionChanged_ErrHandler
+
+        EnableToolbarButtons()
+
+        If TextControl.Text = "" Then
+            TSMenuItemAllSelect.Enabled = False
+        Else
+            TSMenuItemAllSelect.Enabled = True
+        End If
+
+        Exit Sub
+
+TextControl_InputPositionChanged_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TSMenuItemSave_Click(sender As Object, e As EventArgs) Handles TSMenuItemSave.Click
+        filesave()
+    End Sub
+
+    Private Sub TSMenuItemSaveAs_Click(sender As Object, e As EventArgs) Handles TSMenuItemSaveAs.Click
+        filesaveas()
+    End Sub
+
+    ''' <summary>
+    ''' Starts a dictation session in this order: local and web licence checks, device and network
+    ''' checks, closing Chrome, opening the result page, joining the hub, closing chromedriver, then
+    ''' launching the hidden Chrome. srn 0 means it was started from the toolbar. Other values skip
+    ''' the toolbar changes and the interim text flush, and use a fixed refresh term of 10.
+    ''' </summary>
+    Private Sub srstart(srn As Integer)
+
+        ' End stops the whole application at once, and no form closing events run.
+        Dim fgwinchrome As Integer = vhashp.vsha1()
+        If fgwinchrome = 0 Then
+            MsgBox("ライセンスされていません。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+            End
+        End If
+
+
+        wflgcheck = 0
+        WebLicenseCheck()
+        ' wflgcheck must be set to a non-zero value outside this method. Until then DoEvents keeps
+        ' pumping messages, including the ones that can set it. Only 1 lets the session start.
+        While wflgcheck = 0
+            Application.DoEvents()
+        End While
+        Select Case wflgcheck
+            Case 1
+                'nop
+            Case Else
+                MsgBox("ライセンスされていません。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+                End
+        End Select
+
+        MsgBox("音声認識結果を任意のソフトに、" & vbNewLine & _
+            "「Ctrl + V キー押下」または、「貼り付け操作」で" & _
+            "貼り付けます。" & vbNewLine & _
+            "「Escキー押下」でクリップボードをクリアします" _
+                    , MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+
+        Dim cw As String
+        Dim dw As String()
+        Dim kw As Integer
+        Dim tw As String
+        Dim dw2 As String()
+        Dim kw2 As Integer
+
+        If waveInGetNumDevs() <= 0 Then
+            Dim wret As MsgBoxResult
+            wret = MsgBox("録音デバイスがすべて無効になっています。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+            If wret = MsgBoxResult.Ok Then
+                recdevicedisp()
+                Exit Sub
+            End If
+            Exit Sub
+        Else
+            If Not System.Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable() Then
+                MsgBox("ネットワークに接続されていません。" & vbNewLine & _
+                       "音声入力を実行するには、ネット接続が必要です。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+                Exit Sub
+            End If
+
+            Dim localAllByName As Process()
+            localAllByName = Process.GetProcessesByName("chrome")
+
+            Dim flginset As Integer = 0
+            ' The question is asked for the first Chrome process only, and the answer applies to
+            ' every process. On No with srn 0, the toolbar returns to the stopped state and
+            ' nothing starts. With any other srn, the loop ends without killing anything and
+            ' startup goes on.
+            For Each item As Process In localAllByName
+                If flginset = 0 Then
+                    Dim msgret As MsgBoxResult
+                    msgret = MsgBox("既にChromeが起動しています。" & vbNewLine _
+                                    & "全てのChromeを強制的に閉じてもよろしいですか？" _
+                                    , MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle) Or MsgBoxStyle.YesNo, "Voice Code")
+                    If msgret = MsgBoxResult.Yes Then
+                        'nop
+                        flginset = 1
+                    Else
+                        flginset = 2
+                    End If
+                End If
+
+                If flginset = 1 Then
+                    item.Kill()
+                ElseIf flginset = 2 Then
+                    If srn = 0 Then
+                        TSBtnSRStart.Enabled = True
+                        TSBtnSRStop.Enabled = False
+                        TSBtnReset.Enabled = False
+                        TSLblRefreshTerm.Enabled = True
+                        TSNum.Enabled = True
+                        Exit Sub
+                    End If
+                End If
+            Next
+
+            ' Grows the form by the interim text box height. srstop shrinks it by the same amount,
+            ' so starts and stops must stay paired.
+            PanelMain.Height = PanelMain.Height + ggcpretextheight
+            Me.Height = Me.Height + ggcpretextheight
+            GcPreTextBox.Visible = True
+
+            formmsgp = New FormMsg
+            formmsgp.LblMsg.Text = "Chromeを起動中です。そのまましばらくお待ちください。"
+            formmsgp.Show()
+
+            Cursor.Current = Cursors.WaitCursor
+
+            Dim wret2 As Integer
+            ' Registers Esc without modifiers as a system-wide hotkey on this window. srstop
+            ' unregisters it using the same id.
+            wret2 = RegisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId1, &H0, Keys.Escape)
+
+            Dim wtextstr As String
+            Dim wlenp As Integer
+
+            If srn = 0 Then
+                ' Leftover interim text is appended to the end of the document before the box is
+                ' cleared, so a new start does not lose it.
+                If GcPreTextBox.Text <> "" Then
+                    wtextstr = ""
+                    wtextstr = GcPreTextBox.Text
+                    TextControl.Focus()
+                    wlenp = TextControl.Text.Length
+                    TextControl.Select(wlenp, wtextstr.Length)
+                    TextControl.Selection.Text = wtextstr
+                    TextControl.Focus()
+                Else
+                    'nop
+                End If
+                GcPreTextBox.Text = ""
+            End If
+
+            ' The session id is the SHA-256 of a new GUID string, written as 64 upper-case hex
+            ' characters. Its first 20 characters become usernamep.
+            Dim newGuid = Guid.NewGuid()
+            Dim arrGuid As Byte() = Encoding.UTF8.GetBytes(newGuid.ToString)
+
+            Dim sha256 As System.Security.Cryptography.SHA256
+            sha256 = New System.Security.Cryptography.SHA256CryptoServiceProvider
+            Dim hashValue As Byte() = sha256.ComputeHash(arrGuid)
+
+            Dim sb As New StringBuilder()
+            For i As Integer = 0 To hashValue.Length - 1
+                sb.AppendFormat("{0:X2}", hashValue(i))
+            Next
+            hash = sb.ToString()
+
+            Dim rndexusage As Integer
+            ' Next(10) returns 0 to 9, so the page number in the URL runs from 1 to 10.
+            rndexusage = randomval.Next(10)
+
+            'server selection
+            dw = New String() {"00", "01", "02", "03", "04", "05", "06", "07", "08", "09", "10"}
+            ' Next(10) returns 0 to 9, so only "00" to "09" can be chosen.
+            kw = randomval.Next(10)
+            cw = dw(kw)
+
+            WebBrowser1.ScriptErrorsSuppressed = True
+            WebBrowser1.Navigate(New System.Uri("https://solrezo.example/VoiceCode/WebVoiceMain/" & cw & "/" & "SRResult" & (rndexusage + 1) & ".aspx?id=" & hash))
+            While Not WebBrowser1.ReadyState = WebBrowserReadyState.Complete
+                Application.DoEvents()
+            End While
+
+            If srn = 0 Then
+                'タイマー開始
+                TSBtnSRStart.Enabled = False
+                TSBtnSRStop.Enabled = True
+                Timer1.Start()
+            Else
+                'nop
+            End If
+
+            usernamep = hash.Substring(0, 20)
+            ivdatap = GeneratePassword1(16)
+
+            Dim fipassword As String = GeneratePassword2(16)
+
+            Dim fnup As NumericUpDown
+            fnup = CType(TSNum.Control, NumericUpDown)
+            Dim ttimeing As Integer = 10
+            If srn = 0 Then
+                ttimeing = Convert.ToInt32(fnup.Value)
+            End If
+
+            'server selection
+            dw2 = New String() {"00", "01", "02", "03", "04", "05", "06", "07", "08", "09", "10"}
+            kw2 = randomval.Next(10)
+            tw = dw2(kw2)
+            hubConnection = New HubConnection("https://solrezo.example/VoiceCode/SVRVV3/" & tw & "/")
+
+            Try
+                ' The SignalR client needs hub proxies created before Start. Wait blocks the UI
+                ' thread until the connection is up, and a failure arrives here as an exception.
+                myHub = hubConnection.CreateHubProxy("vHub")
+                hubConnection.Start().Wait()
+            Catch ex As Exception
+                MsgBox("正しくネット接続されていない可能性があります。" & vbNewLine _
+                       & "ネット接続を確認してください。" _
+                       , MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+                Exit Sub
+            End Try
+
+            ' Results are later appended to whatever the clipboard holds (see srstop), so the
+            ' clipboard starts empty.
+            System.Windows.Forms.Clipboard.Clear()
+
+            ' SignalR raises handlers on background threads. This dispatcher belongs to the UI
+            ' thread, so Invoke runs wreceivemsg there while the hub thread waits.
+            _dispather = System.Windows.Threading.Dispatcher.CurrentDispatcher
+            myHub.On(Of String, String)("Receive",
+                                    Sub(username, message)
+                                        _dispather.Invoke(
+                    Sub()
+                        wreceivemsg(username, message)
+                    End Sub)
+                                    End Sub)
+
+            _dispather2 = System.Windows.Threading.Dispatcher.CurrentDispatcher
+            myHub.On(Of String, String)("ReceiveInterTrim",
+                                    Sub(username, message)
+                                        _dispather2.Invoke(
+                    Sub()
+                        wreceivemsgtrim(username, message)
+                    End Sub)
+                                    End Sub)
+
+            ' The handlers are registered before Join so that no message for this group is missed.
+            ' The returned task is not waited on.
+            myHub.Invoke("Join", usernamep)
+
+            ' Any chromedriver still running, from this or another program, is killed before a new
+            ' one starts.
+            Dim localAllByName2 As Process()
+            localAllByName2 = Process.GetProcessesByName("chromedriver")
+
+            For Each item2 As Process In localAllByName2
+                item2.Kill()
+            Next
+
+            'errorの場合フレームワークアップグレードの聞く
+            Try
+                service = ChromeDriverService.CreateDefaultService()
+                service.HideCommandPromptWindow = True
+                ' The window is placed 2000 pixels above the screen so the browser stays out of
+                ' sight. --use-fake-ui-for-media-stream grants microphone access without a prompt.
+                Dim fpw As String = "--window-position=0,-2000"
+                Dim as1 As String = "--window-size=" & 1015 & ",800"
+                Dim options As New ChromeOptions()
+                options.AddArgument(fpw)
+                options.AddArgument(as1)
+                options.AddArgument("--disable-infobars")
+                options.AddArgument("--allow-running-insecure-content")
+                options.AddArgument("--use-fake-ui-for-media-stream")
+
+                webDriver = New ChromeDriver(service, options)
+                ' This page is opened on the same server index as WebBrowser1. It receives the
+                ' session id, the two generated values, the refresh term and the hub server index.
+                webDriver.Navigate().GoToUrl("https://solrezo.example/VoiceCode/WebVoiceMain/" & cw & "/" & "Default.aspx?id=" & usernamep _
+                                       & "&iv=" & ivdatap _
+                                       & "&ip=" & fipassword _
+                                        & "&it=" & ttimeing _
+                                        & "&ir=" & tw _
+                                       )
+            Catch ex As Exception
+                ' ChromeDriver creation or navigation failed. The toolbar is reset and srstop(0)
+                ' is called to undo the session setup.
+                Timer1.Stop()
+                MsgBox("ご利用のChromeのバージョンとchromedriverに不整合があります。" & vbNewLine _
+                       & "更新が必要です。" & vbNewLine _
+                       & "説明ページを開きます。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+                System.Diagnostics.Process.Start("https://cybevel.example/faq/")
+                TSBtnSRStart.Enabled = True
+                TSBtnSRStop.Enabled = False
+                TSBtnReset.Enabled = False
+                TSLblRefreshTerm.Enabled = True
+                TSNum.Enabled = True
+                srstop(0)
+            End Try
+
+            Cursor.Current = Cursors.Default
+
+            formmsgp.Close()
+
+            Exit Sub
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Ends a session. With srn 0, interim text still in the box is appended to both the clipboard
+    ''' and the document, and the toolbar is reset. The hotkey is released last.
+    ''' </summary>
+    Private Sub srstop(srn As Integer)
+
+        On Error GoTo srstop_ErrHandler
+
+        Timer1.Stop()
+
+        PanelMain.Height = PanelMain.Height - ggcpretextheight
+        Me.Height = Me.Height - ggcpretextheight
+        GcPreTextBox.Visible = False
+
+        formmsgp.Close()
+        formmsgp = New FormMsg
+        formmsgp.LblMsg.Text = "Chromeを終了中です。そのまましばらくお待ちください。"
+        formmsgp.Show()
+
+        Wait(500)
+
+        Cursor.Current = Cursors.WaitCursor
+
+        ' Quit closes the browser and its driver, and any chromedriver processes still left are
+        ' killed after it.
+        webDriver.Quit()
+
+        Dim localAllByName2 As Process()
+        localAllByName2 = Process.GetProcessesByName("chromedriver")
+
+        For Each item2 As Process In localAllByName2
+            item2.Kill()
+        Next
+
+        If srn = 0 Then
+            TSBtnSRStart.Enabled = True
+            TSBtnSRStop.Enabled = False
+            TSBtnReset.Enabled = False
+            If GcPreTextBox.Text.Length > 0 Then
+                Dim currentclip As String
+                currentclip = System.Windows.Forms.Clipboard.GetText()
+                ' The interim text is added after the current clipboard text with a newline, so a
+                ' single paste gives everything recognised.
+                System.Windows.Forms.Clipboard.SetText(currentclip & GcPreTextBox.Text & vbNewLine)
+                TextControl.Focus()
+                Dim lenc As Integer = TextControl.Text.Length
+                TextControl.Select(lenc, GcPreTextBox.Text.Length)
+                Dim stre As String
+                stre = GcPreTextBox.Text
+                TextControl.Selection.Text = stre & vbNewLine
+                GcPreTextBox.Text = ""
+                TextControl.Focus()
+            End If
+
+        End If
+
+        Cursor.Current = Cursors.Default
+
+        formmsgp.Close()
+
+        Dim fwh As Int32
+        fwh = UnregisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId1)
+
+
+        Exit Sub
+srstop_ErrHandler:
+        ' Any error jumps here. Only the wait message is closed, and the remaining steps are
+        ' skipped.
+        formmsgp.Close()
+        Exit Sub
+    End Sub
+
+    Private Sub TSMenuItemEnd_Click(sender As Object, e As EventArgs) Handles TSMenuItemEnd.Click
+        Me.Close()
+    End Sub
+
+    Private Sub TSBtnSRStart_Click(sender As Object, e As EventArgs) Handles TSBtnSRStart.Click
+        On Error GoTo err
+
+        ' The toolbar switches to the running state before srstart so the start button cannot be
+        ' clicked again while srstart pumps messages.
+        TSBtnSRStart.Enabled = False
+        TSBtnSRStop.Enabled = True
+        TSBtnReset.Enabled = True
+        TSLblRefreshTerm.Enabled = False
+        TSNum.Enabled = False
+        srstart(0)
+        Exit Sub
+err:
+
+    End Sub
+
+    Private Sub TSBtnSRStop_Click(sender As Object, e As EventArgs) Handles TSBtnSRStop.Click
+        On Error GoTo err
+
+        TSBtnSRStart.Enabled = True
+        TSBtnSRStop.Enabled = False
+        TSBtnReset.Enabled = False
+        TSLblRefreshTerm.Enabled = True
+        TSNum.Enabled = True
+        srstop(0)
+        Exit Sub
+err:
+
+    End Sub
+
+
+End Class
