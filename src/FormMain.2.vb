@@ -45,7 +45,49 @@ Partial Public Class FormMain
     Private wflgcheck As Integer
     Private ggcpretextheight As Integer
 
+    Private Const WM_HOTKEY As Integer = &H312
+
+    Private Declare Function RegisterHotKey Lib "user32" (ByVal hWnd As Integer, ByVal id As Integer, ByVal fsModifiers As Integer, ByVal vk As Integer) As Integer
+    Private Declare Function UnregisterHotKey Lib "user32" (ByVal hWnd As Integer, ByVal id As Integer) As Integer
+    Private Declare Function waveInGetNumDevs Lib "winmm" () As Integer
+
+    'パスワード用の文字
+    Private Const pwchars As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz0123456789"
+
 #End Region
+
+    Private Sub FormMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        On Error GoTo FormMain_Load_ErrHandler
+
+        vhashp = New VHash
+        randomval = New Random
+        dfilename = "無題"
+
+        'リフレッシュ間隔［秒］（srn が 0 以外の srstart は 10 に固定）
+        Dim fnup As New NumericUpDown
+        fnup.Minimum = 1
+        fnup.Maximum = 60
+        fnup.Value = 10
+        TSNum = New ToolStripControlHost(fnup)
+        TSNum.AutoSize = False
+        TSNum.Width = 50
+        ToolStripMic.Items.Insert(ToolStripMic.Items.IndexOf(TSLblRefreshTerm) + 1, TSNum)
+        fnup.Width = 50
+
+        ' The interim text box stays hidden until srstart grows the form by its height.
+        ggcpretextheight = GcPreTextBox.Height
+        GcPreTextBox.Visible = False
+        PanelMain.Height = PanelMain.Height - ggcpretextheight
+        Me.Height = Me.Height - ggcpretextheight
+
+        TSBtnSRStop.Enabled = False
+        TSBtnReset.Enabled = False
+
+        Exit Sub
+
+FormMain_Load_ErrHandler:
+        Exit Sub
+    End Sub
 
     ''' <summary>
     ''' Rates the input volume from a recorded WAVE file and colours the level indicator. Any error
@@ -210,6 +252,72 @@ wave_read_ErrHandler:
         editdelete()
     End Sub
 
+    Private Sub editundo()
+        On Error GoTo editundo_ErrHandler
+
+        TextControl.Undo()
+
+        Exit Sub
+
+editundo_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub editredo()
+        On Error GoTo editredo_ErrHandler
+
+        TextControl.Redo()
+
+        Exit Sub
+
+editredo_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub editcut()
+        On Error GoTo editcut_ErrHandler
+
+        TextControl.Cut()
+
+        Exit Sub
+
+editcut_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub editcopy()
+        On Error GoTo editcopy_ErrHandler
+
+        TextControl.Copy()
+
+        Exit Sub
+
+editcopy_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub editpaste()
+        On Error GoTo editpaste_ErrHandler
+
+        TextControl.Paste()
+
+        Exit Sub
+
+editpaste_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub editdelete()
+        On Error GoTo editdelete_ErrHandler
+
+        TextControl.Selection.Text = ""
+
+        Exit Sub
+
+editdelete_ErrHandler:
+        Exit Sub
+    End Sub
+
     Private Sub editallselect()
         On Error GoTo editallselect_ErrHandler
 
@@ -347,6 +455,51 @@ TextControl_InputPositionChanged_ErrHandler:
 
     Private Sub TSMenuItemSaveAs_Click(sender As Object, e As EventArgs) Handles TSMenuItemSaveAs.Click
         filesaveas()
+    End Sub
+
+    ''' <summary>
+    ''' Saves to the current file, or asks for a name where the document has none yet.
+    ''' </summary>
+    Private Sub filesave()
+        If dfilename = "無題" Then
+            filesaveas()
+        Else
+            filewrite(dfilename)
+        End If
+    End Sub
+
+    Private Sub filesaveas()
+        On Error GoTo filesaveas_ErrHandler
+
+        Dim sfd As New SaveFileDialog
+        sfd.Filter = "テキスト ファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*"
+        If sfd.ShowDialog(Me) = DialogResult.OK Then
+            filewrite(sfd.FileName)
+        End If
+
+        Exit Sub
+
+filesaveas_ErrHandler:
+        Exit Sub
+    End Sub
+
+    ''' <summary>
+    ''' Writes the document as plain text in code page 932 (Japanese Windows) and makes that file
+    ''' the current one.
+    ''' </summary>
+    Private Sub filewrite(filename As String)
+        On Error GoTo filewrite_ErrHandler
+
+        File.WriteAllText(filename, TextControl.Text, Encoding.GetEncoding(932))
+        dfilename = filename
+        gdirty = False
+        Me.Text = "Voice Code" & " [" & dfilename & "]" & " --norrirex"
+
+        Exit Sub
+
+filewrite_ErrHandler:
+        MsgBox("ファイルを保存できませんでした。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+        Exit Sub
     End Sub
 
     ''' <summary>
@@ -635,6 +788,110 @@ TextControl_InputPositionChanged_ErrHandler:
             Exit Sub
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Asks the program's server for the licence page. WebBrowserCheck_DocumentCompleted sets
+    ''' wflgcheck from it: 1 where the page grants the licence, else 2.
+    ''' </summary>
+    Private Sub WebLicenseCheck()
+        On Error GoTo WebLicenseCheck_ErrHandler
+
+        WebBrowserCheck.Navigate(New System.Uri("https://solrezo.example/VoiceCode/License/LicenseCheck.aspx"))
+
+        Exit Sub
+
+WebLicenseCheck_ErrHandler:
+        wflgcheck = 2
+        Exit Sub
+    End Sub
+
+    Private Sub WebBrowserCheck_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowserCheck.DocumentCompleted
+        On Error GoTo WebBrowserCheck_DocumentCompleted_ErrHandler
+
+        If WebBrowserCheck.DocumentText.Trim() = "OK" Then
+            wflgcheck = 1
+        Else
+            wflgcheck = 2
+        End If
+
+        Exit Sub
+
+WebBrowserCheck_DocumentCompleted_ErrHandler:
+        wflgcheck = 2
+        Exit Sub
+    End Sub
+
+    ''' <summary>
+    ''' Opens the Recording tab of Windows' sound settings.
+    ''' </summary>
+    Private Sub recdevicedisp()
+        On Error GoTo recdevicedisp_ErrHandler
+
+        Process.Start("control", "mmsys.cpl,,1")
+
+        Exit Sub
+
+recdevicedisp_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Function GeneratePassword1(n As Integer) As String
+        Dim sb As New StringBuilder()
+        For i As Integer = 1 To n
+            sb.Append(pwchars(randomval.Next(pwchars.Length)))
+        Next
+        Return sb.ToString()
+    End Function
+
+    Private Function GeneratePassword2(n As Integer) As String
+        Dim rbytes(n - 1) As Byte
+        Dim rng As New RNGCryptoServiceProvider()
+        rng.GetBytes(rbytes)
+        Dim sb As New StringBuilder()
+        For Each b As Byte In rbytes
+            sb.Append(pwchars(b Mod pwchars.Length))
+        Next
+        Return sb.ToString()
+    End Function
+
+    ''' <summary>
+    ''' Waits ms milliseconds while pumping messages, so that forms still paint.
+    ''' </summary>
+    Private Sub Wait(ms As Integer)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        While sw.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+    End Sub
+
+    ''' <summary>
+    ''' A final result: appended to the clipboard's text and to the end of the document, as srstop
+    ''' flushes interim text, and the interim text box is emptied.
+    ''' </summary>
+    Private Sub wreceivemsg(username As String, message As String)
+        On Error GoTo wreceivemsg_ErrHandler
+
+        Dim currentclip As String
+        currentclip = System.Windows.Forms.Clipboard.GetText()
+        System.Windows.Forms.Clipboard.SetText(currentclip & message & vbNewLine)
+        Dim lenc As Integer = TextControl.Text.Length
+        TextControl.Select(lenc, 0)
+        TextControl.Selection.Text = message & vbNewLine
+        GcPreTextBox.Text = ""
+
+        Exit Sub
+
+wreceivemsg_ErrHandler:
+        Exit Sub
+    End Sub
+
+    ''' <summary>
+    ''' An interim result: shown in the interim text box until the final one arrives.
+    ''' </summary>
+    Private Sub wreceivemsgtrim(username As String, message As String)
+        GcPreTextBox.Text = message
     End Sub
 
     ''' <summary>

@@ -1,0 +1,105 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+
+' Each test drives a FormMain shown as the program shows it.
+Public Class FormMainTests
+    Implements IDisposable
+
+    Private ReadOnly form As FormMain
+
+    Public Sub New()
+        form = New FormMain()
+        form.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        form.Dispose()
+    End Sub
+
+    Private Function CallPrivate(name As String, ParamArray args As Object()) As Object
+        Return GetType(FormMain).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, args)
+    End Function
+
+    Private Sub SendHotkey(id As Integer)
+        CallPrivate("WndProc", Message.Create(form.Handle, &H312, New IntPtr(id), IntPtr.Zero))
+    End Sub
+
+    <Fact>
+    Public Sub StartStateShowsToolbarsAndHidesInterimBox()
+        Assert.Equal("Voice Code [無題]  --norrirex", form.Text)
+        Dim host = form.ToolStripMic.Items(form.ToolStripMic.Items.IndexOf(form.TSLblRefreshTerm) + 1)
+        Dim num = Assert.IsType(Of NumericUpDown)(DirectCast(host, ToolStripControlHost).Control)
+        Assert.Equal(10D, num.Value)
+        Assert.True(form.TSBtnSRStart.Enabled)
+        Assert.False(form.TSBtnSRStop.Enabled)
+        Assert.False(form.TSBtnReset.Enabled)
+        Assert.False(form.GcPreTextBox.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub EditMenuWorksOnTypedText()
+        Dim tc = form.TextControl
+        tc.Focus()
+        tc.SelectedText = "音声 入力"
+        Assert.Equal("Voice Code [無題]* --norrirex", form.Text)
+
+        form.TSMenuItemAllSelect.PerformClick()
+        Assert.Equal(tc.TextLength, tc.SelectionLength)
+        Assert.True(form.TSMenuItemCut.Enabled)
+        form.TSMenuItemCut.PerformClick()
+        Assert.Equal("", tc.Text)
+        Assert.True(form.TSMenuItemPaste.Enabled)
+        form.TSMenuItemPaste.PerformClick()
+        Assert.Equal("音声 入力", tc.Text)
+
+        tc.Select(0, 2)
+        form.EnableToolbarButtons()
+        form.TSMenuItemCopy.PerformClick()
+        Assert.Equal("音声", Clipboard.GetText())
+        form.TSMenuItemDelete.PerformClick()
+        Assert.Equal(" 入力", tc.Text)
+        form.TSMenuItemUndo.PerformClick()
+        Assert.Equal("音声 入力", tc.Text)
+        form.TSMenuItemRedo.PerformClick()
+        Assert.Equal(" 入力", tc.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesCodePage932AndClearsDirtyMark()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "VoiceCodeSave.txt")
+        form.dfilename = path
+        form.TextControl.SelectedText = "保存テスト"
+        form.TSMenuItemSave.PerformClick()
+        Assert.Equal("保存テスト", File.ReadAllText(path, Encoding.GetEncoding(932)))
+        Assert.False(form.gdirty)
+        Assert.Equal("Voice Code [" & path & "] --norrirex", form.Text)
+        File.Delete(path)
+    End Sub
+
+    <Fact>
+    Public Sub EscHotkeyClearsClipboard()
+        Clipboard.SetText("認識結果")
+        SendHotkey(1025)
+        Assert.False(Clipboard.ContainsText())
+    End Sub
+
+    <Fact>
+    Public Sub ResultsGoToClipboardDocumentAndInterimBox()
+        Clipboard.SetText("一つ目" & vbNewLine)
+        CallPrivate("wreceivemsgtrim", "user", "二つ")
+        Assert.Equal("二つ", form.GcPreTextBox.Text)
+        CallPrivate("wreceivemsg", "user", "二つ目")
+        Assert.Equal("一つ目" & vbNewLine & "二つ目" & vbNewLine, Clipboard.GetText())
+        Assert.StartsWith("二つ目", form.TextControl.Text)
+        Assert.Equal("", form.GcPreTextBox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub F2ClearsInterimBox()
+        form.GcPreTextBox.Text = "途中の結果"
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.GcPreTextBox, {New KeyEventArgs(Keys.F2)})
+        Assert.Equal("", form.GcPreTextBox.Text)
+    End Sub
+End Class
