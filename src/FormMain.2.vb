@@ -53,6 +53,8 @@ Partial Public Class FormMain
 
     'パスワード用の文字
     Private Const pwchars As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz0123456789"
+    '開く・保存ダイアログのファイルの種類
+    Private Const txtfilter As String = "テキスト ファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*"
 
 #End Region
 
@@ -457,6 +459,54 @@ TextControl_InputPositionChanged_ErrHandler:
         filesaveas()
     End Sub
 
+    Private Sub TSMenuItemNew_Click(sender As Object, e As EventArgs) Handles TSMenuItemNew.Click
+        On Error GoTo TSMenuItemNew_Click_ErrHandler
+
+        TextControl.Text = ""
+        dfilename = "無題"
+        gdirty = False
+        Me.Text = "Voice Code [無題]  --norrirex"
+
+        Exit Sub
+
+TSMenuItemNew_Click_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TSMenuItemOpen_Click(sender As Object, e As EventArgs) Handles TSMenuItemOpen.Click
+        On Error GoTo TSMenuItemOpen_Click_ErrHandler
+
+        Dim ofd As New OpenFileDialog
+        ofd.Filter = txtfilter
+        If ofd.ShowDialog(Me) = DialogResult.OK Then
+            fileread(ofd.FileName)
+        End If
+
+        Exit Sub
+
+TSMenuItemOpen_Click_ErrHandler:
+        Exit Sub
+    End Sub
+
+    ''' <summary>
+    ''' Reads a plain text file in code page 932, as filewrite writes it, and makes it the current one.
+    ''' </summary>
+    Private Sub fileread(filename As String)
+        On Error GoTo fileread_ErrHandler
+
+        TextControl.Text = File.ReadAllText(filename, Encoding.GetEncoding(932))
+        ' Loading fires Changed, which marks the title; a file just read is not changed.
+        dfilename = filename
+        gdirty = False
+        Me.Text = "Voice Code" & " [" & dfilename & "]" & " --norrirex"
+
+        Exit Sub
+
+fileread_ErrHandler:
+        MsgBox("ファイルを開けませんでした。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+        Exit Sub
+    End Sub
+
     ''' <summary>
     ''' Saves to the current file, or asks for a name where the document has none yet.
     ''' </summary>
@@ -472,7 +522,7 @@ TextControl_InputPositionChanged_ErrHandler:
         On Error GoTo filesaveas_ErrHandler
 
         Dim sfd As New SaveFileDialog
-        sfd.Filter = "テキスト ファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*"
+        sfd.Filter = txtfilter
         If sfd.ShowDialog(Me) = DialogResult.OK Then
             filewrite(sfd.FileName)
         End If
@@ -964,6 +1014,63 @@ srstop_ErrHandler:
         ' skipped.
         formmsgp.Close()
         Exit Sub
+    End Sub
+
+    ''' <summary>
+    ''' Replaces the whole document through the TextControl, so that Undo takes it back and the
+    ''' title's dirty mark follows as for typing.
+    ''' </summary>
+    Private Sub textreplace(newtext As String)
+        TextControl.SelectAll()
+        TextControl.Selection.Text = newtext
+    End Sub
+
+    Private Sub TSMenuItemRemoveCR_Click(sender As Object, e As EventArgs) Handles TSMenuItemRemoveCR.Click
+        On Error GoTo TSMenuItemRemoveCR_Click_ErrHandler
+
+        textreplace(TextControl.Text.Replace(vbCr, "").Replace(vbLf, ""))
+
+        Exit Sub
+
+TSMenuItemRemoveCR_Click_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TStripMenuItemSpaceDel_Click(sender As Object, e As EventArgs) Handles TStripMenuItemSpaceDel.Click
+        On Error GoTo TStripMenuItemSpaceDel_Click_ErrHandler
+
+        textreplace(TextControl.Text.Replace(" ", "").Replace("　", ""))
+
+        Exit Sub
+
+TStripMenuItemSpaceDel_Click_ErrHandler:
+        Exit Sub
+    End Sub
+
+    ''' <summary>
+    ''' Recognised text comes one utterance a line, with spaces at its pauses: each pause inside a
+    ''' line becomes 、 and each line that does not already end in a mark gets 。.
+    ''' </summary>
+    Private Sub TSBtnKutoTen_Click(sender As Object, e As EventArgs) Handles TSBtnKutoTen.Click
+        On Error GoTo TSBtnKutoTen_Click_ErrHandler
+
+        Dim lines As String() = TextControl.Text.Split(CChar(vbLf))
+        For i As Integer = 0 To lines.Length - 1
+            lines(i) = System.Text.RegularExpressions.Regex.Replace(lines(i).Trim(" "c, "　"c, CChar(vbCr)), "[ 　]+", "、")
+            If lines(i) <> "" AndAlso "。、？！".IndexOf(lines(i).Chars(lines(i).Length - 1)) < 0 Then
+                lines(i) = lines(i) & "。"
+            End If
+        Next
+        textreplace(String.Join(vbLf, lines))
+
+        Exit Sub
+
+TSBtnKutoTen_Click_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TSMenuItemVersion_Click(sender As Object, e As EventArgs) Handles TSMenuItemVersion.Click
+        MsgBox("Voice Code" & vbNewLine & "バージョン " & My.Application.Info.Version.ToString(), MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
     End Sub
 
     Private Sub TSMenuItemEnd_Click(sender As Object, e As EventArgs) Handles TSMenuItemEnd.Click

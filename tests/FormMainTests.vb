@@ -102,4 +102,59 @@ Public Class FormMainTests
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.GcPreTextBox, {New KeyEventArgs(Keys.F2)})
         Assert.Equal("", form.GcPreTextBox.Text)
     End Sub
+
+    <Fact>
+    Public Sub NewEmptiesDocumentAndResetsTitle()
+        form.TextControl.SelectedText = "古い文書"
+        form.dfilename = "古い.txt"
+        form.TSMenuItemNew.PerformClick()
+        Assert.Equal("", form.TextControl.Text)
+        Assert.Equal("無題", form.dfilename)
+        Assert.False(form.gdirty)
+        Assert.Equal("Voice Code [無題]  --norrirex", form.Text)
+    End Sub
+
+    <Fact>
+    Public Sub OpenReadsCodePage932File()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "VoiceCodeOpen.txt")
+        File.WriteAllText(path, "開く" & vbLf & "テスト", Encoding.GetEncoding(932))
+        CallPrivate("fileread", path)
+        Assert.Equal("開く" & vbLf & "テスト", form.TextControl.Text)
+        Assert.Equal(path, form.dfilename)
+        Assert.False(form.gdirty)
+        Assert.Equal("Voice Code [" & path & "] --norrirex", form.Text)
+        File.Delete(path)
+    End Sub
+
+    <Fact>
+    Public Sub RemoveLineBreaksCanBeUndone()
+        form.TextControl.SelectedText = "一行目" & vbLf & "二行目"
+        form.TSMenuItemRemoveCR.PerformClick()
+        Assert.Equal("一行目二行目", form.TextControl.Text)
+        form.TSMenuItemUndo.PerformClick()
+        Assert.Equal("一行目" & vbLf & "二行目", form.TextControl.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SpaceDeleteRemovesHalfAndFullWidthSpaces()
+        form.TextControl.SelectedText = "音声 入力　です"
+        form.TStripMenuItemSpaceDel.PerformClick()
+        Assert.Equal("音声入力です", form.TextControl.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PunctuationMarksPausesAndLineEnds()
+        form.TextControl.SelectedText = "今日は 晴れ　 です " & vbLf & "明日は？" & vbLf & vbLf & "そう"
+        form.TSBtnKutoTen.PerformClick()
+        Assert.Equal("今日は、晴れ、です。" & vbLf & "明日は？" & vbLf & vbLf & "そう。", form.TextControl.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TextToolsLeaveEmptyDocumentEmpty()
+        For Each item As ToolStripItem In {form.TSMenuItemRemoveCR, form.TStripMenuItemSpaceDel, form.TSBtnKutoTen}
+            item.PerformClick()
+            Assert.Equal("", form.TextControl.Text)
+        Next
+        Assert.False(form.gdirty)
+    End Sub
 End Class
