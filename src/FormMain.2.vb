@@ -50,6 +50,11 @@ Partial Public Class FormMain
     Private Declare Function RegisterHotKey Lib "user32" (ByVal hWnd As Integer, ByVal id As Integer, ByVal fsModifiers As Integer, ByVal vk As Integer) As Integer
     Private Declare Function UnregisterHotKey Lib "user32" (ByVal hWnd As Integer, ByVal id As Integer) As Integer
     Private Declare Function waveInGetNumDevs Lib "winmm" () As Integer
+    Private Declare Function mciSendString Lib "winmm" Alias "mciSendStringA" (ByVal lpstrCommand As String, ByVal lpstrReturnString As StringBuilder, ByVal uReturnLength As Integer, ByVal hwndCallback As IntPtr) As Integer
+
+    'レベルチェック用の録音ファイルと録音秒数
+    Private ReadOnly recfilename As String = Path.Combine(Path.GetTempPath(), "VoiceCodeRec.wav")
+    Private recseconds As Integer
 
     'パスワード用の文字
     Private Const pwchars As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz0123456789"
@@ -227,6 +232,117 @@ FormMain_Load_ErrHandler:
         Exit Sub
 
 wave_read_ErrHandler:
+        Exit Sub
+    End Sub
+
+    ''' <summary>
+    ''' Records from the default input, 16-bit mono, for up to 10 seconds (TimerRec).
+    ''' </summary>
+    Private Sub TSBtnSoundRec_Click(sender As Object, e As EventArgs) Handles TSBtnSoundRec.Click
+        On Error GoTo TSBtnSoundRec_Click_ErrHandler
+
+        mciSendString("open new type waveaudio alias reccheck", Nothing, 0, IntPtr.Zero)
+        mciSendString("set reccheck bitspersample 16 channels 1 samplespersec 22050 bytespersec 44100 alignment 2", Nothing, 0, IntPtr.Zero)
+        mciSendString("record reccheck", Nothing, 0, IntPtr.Zero)
+
+        TSBtnSoundRec.Enabled = False
+        TSBtnSoundPlay.Enabled = False
+        TSBtnSoundRecStop.Enabled = True
+        recseconds = 0
+        TimerRec.Start()
+
+        Exit Sub
+
+TSBtnSoundRec_Click_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TimerRec_Tick(sender As Object, e As EventArgs) Handles TimerRec.Tick
+        recseconds = recseconds + 1
+        If recseconds >= 10 Then
+            recstop()
+        End If
+    End Sub
+
+    Private Sub TSBtnSoundRecStop_Click(sender As Object, e As EventArgs) Handles TSBtnSoundRecStop.Click
+        recstop()
+    End Sub
+
+    ''' <summary>
+    ''' Stops recording, saves it to recfilename and rates it with wave_read. The buttons are put
+    ''' back first, so that a failing MCI call leaves them usable.
+    ''' </summary>
+    Private Sub recstop()
+        On Error GoTo recstop_ErrHandler
+
+        TimerRec.Stop()
+        TSBtnSoundRec.Enabled = True
+        TSBtnSoundPlay.Enabled = True
+        TSBtnSoundRecStop.Enabled = False
+
+        mciSendString("stop reccheck", Nothing, 0, IntPtr.Zero)
+        mciSendString("save reccheck """ & recfilename & """", Nothing, 0, IntPtr.Zero)
+        mciSendString("close reccheck", Nothing, 0, IntPtr.Zero)
+
+        wave_read(recfilename)
+
+        Exit Sub
+
+recstop_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TSBtnSoundPlay_Click(sender As Object, e As EventArgs) Handles TSBtnSoundPlay.Click
+        On Error GoTo TSBtnSoundPlay_Click_ErrHandler
+
+        mciSendString("open """ & recfilename & """ type waveaudio alias playcheck", Nothing, 0, IntPtr.Zero)
+        mciSendString("play playcheck", Nothing, 0, IntPtr.Zero)
+
+        TSBtnSoundStop.Enabled = True
+        TSBtnSoundPlay.Enabled = False
+        TSBtnSoundRec.Enabled = False
+        TimerPlay.Start()
+
+        Exit Sub
+
+TSBtnSoundPlay_Click_ErrHandler:
+        Exit Sub
+    End Sub
+
+    Private Sub TimerPlay_Tick(sender As Object, e As EventArgs) Handles TimerPlay.Tick
+        On Error GoTo TimerPlay_Tick_ErrHandler
+
+        Dim playmode As New StringBuilder(128)
+        mciSendString("status playcheck mode", playmode, playmode.Capacity, IntPtr.Zero)
+        If playmode.ToString() <> "playing" Then
+            playstop()
+        End If
+
+        Exit Sub
+
+TimerPlay_Tick_ErrHandler:
+        playstop()
+        Exit Sub
+    End Sub
+
+    Private Sub TSBtnSoundStop_Click(sender As Object, e As EventArgs) Handles TSBtnSoundStop.Click
+        playstop()
+    End Sub
+
+    Private Sub playstop()
+        On Error GoTo playstop_ErrHandler
+
+        TimerPlay.Stop()
+        TSBtnSoundStop.Enabled = False
+        TSBtnSoundPlay.Enabled = True
+        TSBtnSoundRec.Enabled = True
+
+        mciSendString("stop playcheck", Nothing, 0, IntPtr.Zero)
+        mciSendString("close playcheck", Nothing, 0, IntPtr.Zero)
+
+        Exit Sub
+
+playstop_ErrHandler:
         Exit Sub
     End Sub
 

@@ -157,4 +157,57 @@ Public Class FormMainTests
         Next
         Assert.False(form.gdirty)
     End Sub
+
+    ' Writes a 16-bit mono WAVE file of n samples alternating +amplitude and -amplitude, with an
+    ' 18-byte fmt chunk and a fact chunk where windowsStyle is set.
+    Private Shared Function WriteWav(amplitude As Short, Optional windowsStyle As Boolean = False) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "VoiceCodeLevel" & amplitude & windowsStyle & ".wav")
+        Const n As Integer = 1000
+        Using w As New BinaryWriter(File.Create(path))
+            w.Write(Encoding.ASCII.GetBytes("RIFF"))
+            w.Write(If(windowsStyle, 50, 36) + n * 2)
+            w.Write(Encoding.ASCII.GetBytes("WAVEfmt "))
+            w.Write(If(windowsStyle, 18, 16))
+            w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(22050) : w.Write(44100) : w.Write(CShort(2)) : w.Write(CShort(16))
+            If windowsStyle Then
+                w.Write(CShort(0))
+                w.Write(Encoding.ASCII.GetBytes("fact")) : w.Write(4) : w.Write(n)
+            End If
+            w.Write(Encoding.ASCII.GetBytes("data")) : w.Write(n * 2)
+            For i As Integer = 0 To n - 1
+                w.Write(If(i Mod 2 = 0, amplitude, CShort(-amplitude)))
+            Next
+        End Using
+        Return path
+    End Function
+
+    Private Function Rate(path As String) As String
+        form.wave_read(path)
+        Return form.TSTBPreLebelWord.Text
+    End Function
+
+    <Fact>
+    Public Sub WaveReadRatesLevelBands()
+        Assert.Equal("小さ過ぎます", Rate(WriteWav(30)))
+        Assert.Equal(Color.Blue, form.TSTBPreLebelColor.BackColor)
+        Assert.Equal("適した音量", Rate(WriteWav(2000)))
+        ' The scale gives 100 for an RMS of 5000, so a full-scale 16-bit signal (about 122) is the
+        ' loudest a recording can rate.
+        Assert.Equal("やや大きい", Rate(WriteWav(32767)))
+        Assert.Equal("状態の目安", Rate(WriteWav(0)))
+        Assert.Equal(Color.White, form.TSTBPreLebelColor.BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub WaveReadSkipsFmtExtensionAndFactChunk()
+        Dim plain As String = Rate(WriteWav(30))
+        Rate(WriteWav(2000))
+        Assert.Equal(plain, Rate(WriteWav(30, True)))
+    End Sub
+
+    <Fact>
+    Public Sub WaveReadLeavesIndicatorForMissingFile()
+        Rate(WriteWav(30))
+        Assert.Equal("小さ過ぎます", Rate(IO.Path.Combine(IO.Path.GetTempPath(), "VoiceCodeNoSuch.wav")))
+    End Sub
 End Class
