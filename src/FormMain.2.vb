@@ -39,6 +39,13 @@ Partial Public Class FormMain
     Private ivdatap As String
 
     Private Const WM_MyHotkeyId1 As Integer = &H401
+    'Ctrl+Alt+F7: 音声認識開始、F8: 停止、F9: 最前面、F10: 閉じる（WndProc）
+    Private Const WM_MyHotkeyId2 As Integer = &H402
+    Private Const WM_MyHotkeyId3 As Integer = &H403
+    Private Const WM_MyHotkeyId4 As Integer = &H404
+    Private Const WM_MyHotkeyId5 As Integer = &H405
+    Private Const MOD_ALT As Integer = &H1
+    Private Const MOD_CONTROL As Integer = &H2
 
     Private TSNum As System.Windows.Forms.ToolStripControlHost
 
@@ -89,6 +96,12 @@ Partial Public Class FormMain
 
         TSBtnSRStop.Enabled = False
         TSBtnReset.Enabled = False
+
+        ' Last, since user32 is missing on Linux and the first call jumps to the handler.
+        RegisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId2, MOD_CONTROL Or MOD_ALT, Keys.F7)
+        RegisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId3, MOD_CONTROL Or MOD_ALT, Keys.F8)
+        RegisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId4, MOD_CONTROL Or MOD_ALT, Keys.F9)
+        RegisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId5, MOD_CONTROL Or MOD_ALT, Keys.F10)
 
         Exit Sub
 
@@ -1204,6 +1217,32 @@ TSBtnKutoTen_Click_ErrHandler:
         TSLblRefreshTerm.Enabled = False
         TSNum.Enabled = False
         srstart(0)
+        Exit Sub
+err:
+
+    End Sub
+
+    ''' <summary>
+    ''' Restarts a running session without touching the toolbar (srn 1).
+    ''' </summary>
+    Private Sub TSBtnReset_Click(sender As Object, e As EventArgs) Handles TSBtnReset.Click
+        On Error GoTo err
+
+        srstop(1)
+        srstart(1)
+        Exit Sub
+err:
+
+    End Sub
+
+    Private Sub TSBtnRecDevice_Click(sender As Object, e As EventArgs) Handles TSBtnRecDevice.Click
+        recdevicedisp()
+    End Sub
+
+    Private Sub TSBtnHowtoMic_Click(sender As Object, e As EventArgs) Handles TSBtnHowtoMic.Click
+        On Error GoTo err
+
+        System.Diagnostics.Process.Start("https://cybevel.example/faq/")
         Exit Sub
 err:
 

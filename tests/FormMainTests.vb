@@ -86,6 +86,12 @@ Public Class FormMainTests
     End Sub
 
     <Fact>
+    Public Sub CloseHotkeyClosesForm()
+        SendHotkey(1029)
+        Assert.True(form.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub ResultsGoToClipboardDocumentAndInterimBox()
         Clipboard.SetText("一つ目" & vbNewLine)
         CallPrivate("wreceivemsgtrim", "user", "二つ")
