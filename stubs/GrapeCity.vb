@@ -1,7 +1,5 @@
 ' Stand-in for GrapeCity InputMan (GrapeCity.Win.Editors), an outside control library that no
 ' registry serves: a text box and the shortcut component that binds keys to its actions.
-Imports System.ComponentModel
-
 Namespace GrapeCity.Win.Editors
 
     Public Class GcTextBox

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Text
-
 ' Each test drives a FormMain shown as the program shows it.
 Public Class FormMainTests
     Implements IDisposable
