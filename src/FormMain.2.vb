@@ -1097,8 +1097,9 @@ wreceivemsg_ErrHandler:
         Cursor.Current = Cursors.WaitCursor
 
         ' Quit closes the browser and its driver, and any chromedriver processes still left are
-        ' killed after it.
-        webDriver.Quit()
+        ' killed after it. The driver is empty where it failed to start.
+        If webDriver IsNot Nothing Then webDriver.Quit()
+        webDriver = Nothing
 
         Dim localAllByName2 As Process()
         localAllByName2 = Process.GetProcessesByName("chromedriver")

@@ -98,6 +98,19 @@ Public Class FormMainTests
         Assert.Equal("", form.GcPreTextBox.Text)
     End Sub
 
+    ' Behind the licence check: srstart has shown its wait window, and Chrome's driver never started.
+    <Fact>
+    Public Sub StopFlushesInterimTextWhenDriverNeverStarted()
+        GetType(FormMain).GetField("formmsgp", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, New FormMsg)
+        form.TSBtnSRStop.Enabled = True
+        Clipboard.SetText("一つ目" & vbNewLine)
+        form.GcPreTextBox.Text = "途中"
+        form.TSBtnSRStop.PerformClick()
+        Assert.Equal("一つ目" & vbNewLine & "途中" & vbNewLine, Clipboard.GetText())
+        Assert.Equal("途中", form.TextControl.Text.TrimEnd())
+        Assert.Equal("", form.GcPreTextBox.Text)
+    End Sub
+
     <Fact>
     Public Sub F2ClearsInterimBox()
         form.GcPreTextBox.Text = "途中の結果"
