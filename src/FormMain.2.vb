@@ -685,7 +685,8 @@ filewrite_ErrHandler:
     ''' Starts a dictation session in this order: local and web licence checks, device and network
     ''' checks, closing Chrome, opening the result page, joining the hub, closing chromedriver, then
     ''' launching the hidden Chrome. srn 0 means it was started from the toolbar. Other values skip
-    ''' the toolbar changes and the interim text flush, and use a fixed refresh term of 10.
+    ''' the toolbar changes and the interim text flush, and use a fixed refresh term of 10. Where the
+    ''' start fails, the toolbar goes back to the stopped state whatever srn is.
     ''' </summary>
     Private Sub srstart(srn As Integer)
 
@@ -728,6 +729,12 @@ filewrite_ErrHandler:
         If waveInGetNumDevs() <= 0 Then
             Dim wret As MsgBoxResult
             wret = MsgBox("録音デバイスがすべて無効になっています。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+            ' Nothing has started, so the toolbar goes back to the stopped state.
+            TSBtnSRStart.Enabled = True
+            TSBtnSRStop.Enabled = False
+            TSBtnReset.Enabled = False
+            TSLblRefreshTerm.Enabled = True
+            TSNum.Enabled = True
             If wret = MsgBoxResult.Ok Then
                 recdevicedisp()
                 Exit Sub
@@ -737,6 +744,11 @@ filewrite_ErrHandler:
             If Not System.Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable() Then
                 MsgBox("ネットワークに接続されていません。" & vbNewLine & _
                        "音声入力を実行するには、ネット接続が必要です。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+                TSBtnSRStart.Enabled = True
+                TSBtnSRStop.Enabled = False
+                TSBtnReset.Enabled = False
+                TSLblRefreshTerm.Enabled = True
+                TSNum.Enabled = True
                 Exit Sub
             End If
 
@@ -877,9 +889,17 @@ filewrite_ErrHandler:
                 myHub = hubConnection.CreateHubProxy("vHub")
                 hubConnection.Start().Wait()
             Catch ex As Exception
+                ' As where ChromeDriver fails below: the toolbar is reset and srstop(0) undoes the
+                ' session setup.
                 MsgBox("正しくネット接続されていない可能性があります。" & vbNewLine _
                        & "ネット接続を確認してください。" _
                        , MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
+                TSBtnSRStart.Enabled = True
+                TSBtnSRStop.Enabled = False
+                TSBtnReset.Enabled = False
+                TSLblRefreshTerm.Enabled = True
+                TSNum.Enabled = True
+                srstop(0)
                 Exit Sub
             End Try
 
