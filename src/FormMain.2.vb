@@ -111,7 +111,7 @@ FormMain_Load_ErrHandler:
 
     ''' <summary>
     ''' Rates the input volume from a recorded WAVE file and colours the level indicator. Any error
-    ''' leaves the indicator as it was, because the handler just exits.
+    ''' leaves the indicator as it was, because the handler only closes the file and exits.
     ''' </summary>
     Public Sub wave_read(filename As String)
         'レベルメータ用
@@ -245,6 +245,7 @@ FormMain_Load_ErrHandler:
         Exit Sub
 
 wave_read_ErrHandler:
+        If filesizer IsNot Nothing Then filesizer.Close()
         Exit Sub
     End Sub
 
