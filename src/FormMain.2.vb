@@ -1121,6 +1121,8 @@ wreceivemsg_ErrHandler:
         ' killed after it. The driver is empty where it failed to start.
         If webDriver IsNot Nothing Then webDriver.Quit()
         webDriver = Nothing
+        ' The session's hub connection ends with it; srstart opens a new one.
+        If hubConnection IsNot Nothing Then hubConnection.Dispose()
 
         Dim localAllByName2 As Process()
         localAllByName2 = Process.GetProcessesByName("chromedriver")
