@@ -62,9 +62,8 @@ Partial Public Class FormMain
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
 
     Protected Overrides Sub WndProc(ByRef m As Message)
-        ' Any runtime error in this procedure, including one raised inside srstart, srstop or
-        ' AppActivate, jumps to the empty handler and returns silently, so that message is never
-        ' passed to the base class.
+        ' A runtime error while a hotkey is handled, including one raised inside srstart, srstop or
+        ' AppActivate, jumps to the handler, which still passes the message to the base class.
         On Error GoTo wndProc_error
 
         ' Only WM_HOTKEY is handled here; every other message falls straight through to
@@ -139,8 +138,11 @@ Partial Public Class FormMain
         End Select
 
         '他のwindowメッセージもコントロールに送るため必要
+wndProc_base:
+        On Error Resume Next
         MyBase.WndProc(m)
         Exit Sub
 wndProc_error:
+        Resume wndProc_base
     End Sub
 End Class
