@@ -73,13 +73,13 @@ Partial Public Class FormMain
                 ' WParam carries the id the hotkey was registered under, so each Case must match a
                 ' registered id exactly.
                 Select Case m.WParam.ToInt32()
-                    Case 1025
+                    Case WM_MyHotkeyId1
                         Clipboard.Clear()
-                    Case 1026
+                    Case WM_MyHotkeyId2
                         ' The enabled state of the start button serves as the "recognition
                         ' running" flag; the toolbar must stay in step with srstart and srstop.
                         If (TSBtnSRStart.Enabled = False) Then
-                            MsgBox("すでに音声認識は開始しています。", 327680, "Voice Code")
+                            MsgBox("すでに音声認識は開始しています。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
                             ' Returning here skips MyBase.WndProc for this message.
                             Exit Sub
                         End If
@@ -94,11 +94,11 @@ Partial Public Class FormMain
                         srstart(0)
 
                         ' 音声認識停止
-                    Case 1027
+                    Case WM_MyHotkeyId3
                         ' A disabled stop state is detected the same way, through the start button
                         ' rather than the stop button.
                         If (TSBtnSRStart.Enabled = True) Then
-                            MsgBox("すでに音声認識は停止しています。", 327680, "Voice Code")
+                            MsgBox("すでに音声認識は停止しています。", MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
                             Exit Sub
                         End If
 
@@ -112,7 +112,7 @@ Partial Public Class FormMain
                         srstop(0)
 
                         ' windowバック最前面
-                    Case 1028
+                    Case WM_MyHotkeyId4
                         ' This scans every running process, not just this one, so another instance
                         ' whose title has both strings can be activated instead.
                         Dim ps As Process()
@@ -130,7 +130,7 @@ Partial Public Class FormMain
                         Next p
 
                         ' 閉じる
-                    Case 1029
+                    Case WM_MyHotkeyId5
                         ' After Close the message still reaches MyBase.WndProc below.
                         Me.Close()
 
