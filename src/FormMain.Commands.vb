@@ -116,122 +116,103 @@ FormMain_Load_ErrHandler:
     Public Sub wave_read(filename As String)
         'レベルメータ用
         On Error GoTo wave_read_ErrHandler
-        Dim fghsize As Integer
-        Dim fspeed As Integer
-        Dim fileSize As Integer, i As Integer, read As Integer
-        Dim readsize As Integer
+        Dim datasize As Integer
+        Dim samplecount As Integer
+        Dim i As Integer
 
-        Dim filesizer As System.IO.FileStream
-        Dim fNowReading As Integer
+        Dim wavefile As System.IO.FileStream
 
-        Dim fb(3), fb2(3), fb3(3), fb4(3), fb5(3), fb6(1), fb7(1), fb8(3), fb9(3) As Byte
-        Dim fb10(1), fb11(1), fb12(1), fb13(3), fb14(3), fb15(3) As Byte
-        Dim fData() As Byte
-        Dim fdata2(), fdata4() As Double
-        Dim fpokedata As Double, dedata As Double
-        Dim fdebugp As Double, fdebugp2 As Double, fdebugp3 As Double
+        Dim riffid(3), riffsize(3), waveid(3), fmtid(3), fmtsize(3), formattag(1), channels(1), samplerate(3), byterate(3) As Byte
+        Dim blockalign(1), bitspersample(1), extsize(1), chunkid(3), chunksize(3), factbody(3), sample(1) As Byte
+        Dim samples() As Double
+        Dim sumsquares As Double, meansquare As Double
+        Dim rms As Double, logrms As Double, level As Double
 
-        filesizer = New FileStream(filename, FileMode.Open, FileAccess.Read)
-        fileSize = CType(filesizer.Length, Integer)
-        '<--Start 2019/12/23
-        ReDim fData(fileSize - 1)
-        '<--End 2019/12/23
-        fNowReading = fileSize
-
-
-        read = 0
-        fNowReading = 0
+        wavefile = New FileStream(filename, FileMode.Open, FileAccess.Read)
 
 
         ' Reads the WAVE header field by field in file order: RIFF id, RIFF size, WAVE id, fmt id,
         ' fmt size, then format tag, channels, sample rate, byte rate, block align and bits per
-        ' sample. The second argument is the buffer offset, not a file position; the stream
-        ' advances by itself.
-        readsize = filesizer.Read(fb, read, 4)
-        readsize = filesizer.Read(fb2, read, 4)
-        readsize = filesizer.Read(fb3, read, 4)
-        readsize = filesizer.Read(fb4, read, 4)
-        readsize = filesizer.Read(fb5, read, 4)
-        readsize = filesizer.Read(fb6, read, 2)
-        readsize = filesizer.Read(fb7, read, 2)
-        readsize = filesizer.Read(fb8, read, 4)
-        readsize = filesizer.Read(fb9, read, 4)
-        readsize = filesizer.Read(fb10, read, 2)
-        readsize = filesizer.Read(fb11, read, 2)
+        ' sample. Each read goes on where the last one ended.
+        wavefile.Read(riffid, 0, 4)
+        wavefile.Read(riffsize, 0, 4)
+        wavefile.Read(waveid, 0, 4)
+        wavefile.Read(fmtid, 0, 4)
+        wavefile.Read(fmtsize, 0, 4)
+        wavefile.Read(formattag, 0, 2)
+        wavefile.Read(channels, 0, 2)
+        wavefile.Read(samplerate, 0, 4)
+        wavefile.Read(byterate, 0, 4)
+        wavefile.Read(blockalign, 0, 2)
+        wavefile.Read(bitspersample, 0, 2)
         ' A 16-byte fmt chunk ends here. An 18-byte one has a 2-byte extension size, which must be
         ' read so the next read lands on the following chunk id.
-        If (BitConverter.ToInt32(fb5, 0) = 18) Then
-            filesizer.Read(fb12, read, 2)
+        If (BitConverter.ToInt32(fmtsize, 0) = 18) Then
+            wavefile.Read(extsize, 0, 2)
         End If
 
-        readsize = filesizer.Read(fb13, read, 4)
-        readsize = filesizer.Read(fb14, read, 4)
+        wavefile.Read(chunkid, 0, 4)
+        wavefile.Read(chunksize, 0, 4)
 
-        fghsize = BitConverter.ToInt32(fb14, 0)
+        datasize = BitConverter.ToInt32(chunksize, 0)
 
         ' If a fact chunk comes before the data chunk, its 4-byte body is skipped and the next
-        ' chunk id and size are read, so fghsize still ends up as the data size.
-        If (System.Text.Encoding.GetEncoding(932).GetString(fb13) = "fact") Then
-            readsize = filesizer.Read(fb15, read, 4)
-            readsize = filesizer.Read(fb13, read, 4)
-            readsize = filesizer.Read(fb14, read, 4)
+        ' chunk id and size are read, so datasize still ends up as the data size.
+        If (System.Text.Encoding.GetEncoding(932).GetString(chunkid) = "fact") Then
+            wavefile.Read(factbody, 0, 4)
+            wavefile.Read(chunkid, 0, 4)
+            wavefile.Read(chunksize, 0, 4)
 
-            fghsize = BitConverter.ToInt32(fb14, 0)
+            datasize = BitConverter.ToInt32(chunksize, 0)
         End If
 
         '<--Start 2019/12/23
-        fspeed = CType(fghsize / 2, Integer)
-        ReDim fdata2(fspeed) 'データ部
+        samplecount = CType(datasize / 2, Integer)
+        ReDim samples(samplecount) 'データ部
         '<--End 2019/12/23
 
-        ReDim fdata4(fspeed)
-
-        ReDim fb3(1)
-
-        fpokedata = 0
-        For i = 0 To fspeed - 1
-            readsize = filesizer.Read(fb3, read, 2)
-            fdata2(i) = BitConverter.ToInt16(fb3, 0)
+        sumsquares = 0
+        For i = 0 To samplecount - 1
+            wavefile.Read(sample, 0, 2)
+            samples(i) = BitConverter.ToInt16(sample, 0)
             ' The sum of squares is kept in a Double because one Int16 square can reach about 1.07
             ' billion, so an Integer sum would overflow after a few samples.
-            fpokedata += fdata2(i) * fdata2(i)
-            fdata4(i) = 0!
+            sumsquares += samples(i) * samples(i)
         Next i
 
-        ' If fspeed is 0 this is 0/0, which gives NaN. No band below matches NaN, so the Else
+        ' If samplecount is 0 this is 0/0, which gives NaN. No band below matches NaN, so the Else
         ' label is shown.
-        dedata = fpokedata / fspeed
+        meansquare = sumsquares / samplecount
 
-        fdebugp = Math.Sqrt(dedata)
+        rms = Math.Sqrt(meansquare)
 
-        fdebugp2 = Math.Log10(fdebugp)
+        logrms = Math.Log10(rms)
         ' The level is log10(RMS) scaled so that an RMS of 5000 gives 100. For example, RMS 10
         ' gives about 27 (blue), RMS 100 about 54 (teal) and RMS 1000 about 81 (green). Silence
         ' gives an RMS of 0, Log10 returns negative infinity, and the Else branch applies.
-        fdebugp3 = (fdebugp2 / Math.Log10(5000)) * 100
+        level = (logrms / Math.Log10(5000)) * 100
 
-
-        If fdebugp3 < 20 And fdebugp3 > 0 Then
+        If level < 20 And level > 0 Then
             TSTBPreLebelColor.BackColor = Color.Magenta
             TSTBPreLebelWord.ForeColor = Color.Magenta
             TSTBPreLebelWord.Text = "ﾃﾞﾊﾞｲｽ反応なし"
-        ElseIf fdebugp3 < 50 And fdebugp3 >= 20 Then
+        ElseIf level < 50 And level >= 20 Then
             TSTBPreLebelColor.BackColor = Color.Blue
             TSTBPreLebelWord.ForeColor = Color.Blue
             TSTBPreLebelWord.Text = "小さ過ぎます"
-        ElseIf fdebugp3 < 70 And fdebugp3 >= 50 Then
+        ElseIf level < 70 And level >= 50 Then
             TSTBPreLebelColor.BackColor = Color.Teal
             TSTBPreLebelWord.ForeColor = Color.Teal
             TSTBPreLebelWord.Text = "やや小さい"
-        ElseIf fdebugp3 < 110 And fdebugp3 >= 70 Then
+        ElseIf level < 110 And level >= 70 Then
             TSTBPreLebelColor.BackColor = Color.Green
             TSTBPreLebelWord.ForeColor = Color.Green
             TSTBPreLebelWord.Text = "適した音量"
-        ElseIf fdebugp3 < 130 And fdebugp3 >= 110 Then
+        ElseIf level < 130 And level >= 110 Then
             TSTBPreLebelColor.BackColor = Color.Orange
             TSTBPreLebelWord.ForeColor = Color.Orange
             TSTBPreLebelWord.Text = "やや大きい"
-        ElseIf fdebugp3 > 130 Then
+        ElseIf level > 130 Then
             TSTBPreLebelColor.BackColor = Color.Red
             TSTBPreLebelWord.ForeColor = Color.Red
             TSTBPreLebelWord.Text = "大き過ぎます"
@@ -240,12 +221,12 @@ FormMain_Load_ErrHandler:
             TSTBPreLebelWord.ForeColor = Color.Black
             TSTBPreLebelWord.Text = "状態の目安"
         End If
-        filesizer.Close()
+        wavefile.Close()
 
         Exit Sub
 
 wave_read_ErrHandler:
-        If filesizer IsNot Nothing Then filesizer.Close()
+        If wavefile IsNot Nothing Then wavefile.Close()
         Exit Sub
     End Sub
 
