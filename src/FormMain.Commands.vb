@@ -33,7 +33,6 @@ Partial Public Class FormMain
     Private hubConnection As HubConnection
     Private myHub As IHubProxy
     Private _dispather As System.Windows.Threading.Dispatcher
-    Private _dispather2 As System.Windows.Threading.Dispatcher
 
     Private usernamep As String
     Private ivdatap As String
@@ -507,8 +506,7 @@ editallselect_ErrHandler:
             TSMenuItemAllSelect.Enabled = True
         End If
 
-        Dim kazu As String = TextControl.Text()
-        If kazu.Length = 0 Then
+        If TextControl.Text.Length = 0 Then
             Exit Sub
         End If
         If gdirty = True Then
@@ -782,10 +780,9 @@ filewrite_ErrHandler:
 
             Cursor.Current = Cursors.WaitCursor
 
-            Dim wret2 As Integer
             ' Registers Esc without modifiers as a system-wide hotkey on this window. srstop
             ' unregisters it using the same id.
-            wret2 = RegisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId1, &H0, Keys.Escape)
+            RegisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId1, &H0, Keys.Escape)
 
             Dim wtextstr As String
             Dim wlenp As Integer
@@ -794,7 +791,6 @@ filewrite_ErrHandler:
                 ' Leftover interim text is appended to the end of the document before the box is
                 ' cleared, so a new start does not lose it.
                 If GcPreTextBox.Text <> "" Then
-                    wtextstr = ""
                     wtextstr = GcPreTextBox.Text
                     TextControl.Focus()
                     wlenp = TextControl.Text.Length
@@ -900,10 +896,9 @@ filewrite_ErrHandler:
                     End Sub)
                                     End Sub)
 
-            _dispather2 = System.Windows.Threading.Dispatcher.CurrentDispatcher
             myHub.On(Of String, String)("ReceiveInterTrim",
                                     Sub(username, message)
-                                        _dispather2.Invoke(
+                                        _dispather.Invoke(
                     Sub()
                         wreceivemsgtrim(username, message)
                     End Sub)
@@ -928,11 +923,9 @@ filewrite_ErrHandler:
                 service.HideCommandPromptWindow = True
                 ' The window is placed 2000 pixels above the screen so the browser stays out of
                 ' sight. --use-fake-ui-for-media-stream grants microphone access without a prompt.
-                Dim fpw As String = "--window-position=0,-2000"
-                Dim as1 As String = "--window-size=" & 1015 & ",800"
                 Dim options As New ChromeOptions()
-                options.AddArgument(fpw)
-                options.AddArgument(as1)
+                options.AddArgument("--window-position=0,-2000")
+                options.AddArgument("--window-size=1015,800")
                 options.AddArgument("--disable-infobars")
                 options.AddArgument("--allow-running-insecure-content")
                 options.AddArgument("--use-fake-ui-for-media-stream")
@@ -1125,9 +1118,7 @@ wreceivemsg_ErrHandler:
                 TextControl.Focus()
                 Dim lenc As Integer = TextControl.Text.Length
                 TextControl.Select(lenc, GcPreTextBox.Text.Length)
-                Dim stre As String
-                stre = GcPreTextBox.Text
-                TextControl.Selection.Text = stre & vbNewLine
+                TextControl.Selection.Text = GcPreTextBox.Text & vbNewLine
                 GcPreTextBox.Text = ""
                 TextControl.Focus()
             End If
@@ -1138,8 +1129,7 @@ wreceivemsg_ErrHandler:
 
         formmsgp.Close()
 
-        Dim fwh As Int32
-        fwh = UnregisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId1)
+        UnregisterHotKey(Me.Handle.ToInt32(), WM_MyHotkeyId1)
 
 
         Exit Sub
