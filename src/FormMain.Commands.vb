@@ -699,12 +699,12 @@ filewrite_ErrHandler:
             "「Escキー押下」でクリップボードをクリアします" _
                     , MsgBoxStyle.MsgBoxSetForeground Or CType(&H40000, MsgBoxStyle), "Voice Code")
 
-        Dim cw As String
-        Dim dw As String()
-        Dim kw As Integer
-        Dim tw As String
-        Dim dw2 As String()
-        Dim kw2 As Integer
+        Dim webserver As String
+        Dim webservers As String()
+        Dim webindex As Integer
+        Dim hubserver As String
+        Dim hubservers As String()
+        Dim hubindex As Integer
 
         If waveInGetNumDevs() <= 0 Then
             Dim wret As MsgBoxResult
@@ -818,18 +818,18 @@ filewrite_ErrHandler:
             Next
             hash = sb.ToString()
 
-            Dim rndexusage As Integer
+            Dim resultindex As Integer
             ' Next(10) returns 0 to 9, so the page number in the URL runs from 1 to 10.
-            rndexusage = randomval.Next(10)
+            resultindex = randomval.Next(10)
 
             'server selection
-            dw = New String() {"00", "01", "02", "03", "04", "05", "06", "07", "08", "09", "10"}
+            webservers = New String() {"00", "01", "02", "03", "04", "05", "06", "07", "08", "09", "10"}
             ' Next(10) returns 0 to 9, so only "00" to "09" can be chosen.
-            kw = randomval.Next(10)
-            cw = dw(kw)
+            webindex = randomval.Next(10)
+            webserver = webservers(webindex)
 
             WebBrowser1.ScriptErrorsSuppressed = True
-            WebBrowser1.Navigate(New System.Uri("https://solrezo.example/VoiceCode/WebVoiceMain/" & cw & "/" & "SRResult" & (rndexusage + 1) & ".aspx?id=" & hash))
+            WebBrowser1.Navigate(New System.Uri("https://solrezo.example/VoiceCode/WebVoiceMain/" & webserver & "/" & "SRResult" & (resultindex + 1) & ".aspx?id=" & hash))
             While Not WebBrowser1.ReadyState = WebBrowserReadyState.Complete
                 Application.DoEvents()
             End While
@@ -850,16 +850,16 @@ filewrite_ErrHandler:
 
             Dim fnup As NumericUpDown
             fnup = CType(TSNum.Control, NumericUpDown)
-            Dim ttimeing As Integer = 10
+            Dim refreshterm As Integer = 10
             If srn = 0 Then
-                ttimeing = Convert.ToInt32(fnup.Value)
+                refreshterm = Convert.ToInt32(fnup.Value)
             End If
 
             'server selection
-            dw2 = New String() {"00", "01", "02", "03", "04", "05", "06", "07", "08", "09", "10"}
-            kw2 = randomval.Next(10)
-            tw = dw2(kw2)
-            hubConnection = New HubConnection("https://solrezo.example/VoiceCode/SVRVV3/" & tw & "/")
+            hubservers = New String() {"00", "01", "02", "03", "04", "05", "06", "07", "08", "09", "10"}
+            hubindex = randomval.Next(10)
+            hubserver = hubservers(hubindex)
+            hubConnection = New HubConnection("https://solrezo.example/VoiceCode/SVRVV3/" & hubserver & "/")
 
             Try
                 ' The SignalR client needs hub proxies created before Start. Wait blocks the UI
@@ -933,11 +933,11 @@ filewrite_ErrHandler:
                 webDriver = New ChromeDriver(service, options)
                 ' This page is opened on the same server index as WebBrowser1. It receives the
                 ' session id, the two generated values, the refresh term and the hub server index.
-                webDriver.Navigate().GoToUrl("https://solrezo.example/VoiceCode/WebVoiceMain/" & cw & "/" & "Default.aspx?id=" & usernamep _
+                webDriver.Navigate().GoToUrl("https://solrezo.example/VoiceCode/WebVoiceMain/" & webserver & "/" & "Default.aspx?id=" & usernamep _
                                        & "&iv=" & ivdatap _
                                        & "&ip=" & fipassword _
-                                        & "&it=" & ttimeing _
-                                        & "&ir=" & tw _
+                                        & "&it=" & refreshterm _
+                                        & "&ir=" & hubserver _
                                        )
             Catch ex As Exception
                 ' ChromeDriver creation or navigation failed. The toolbar is reset and srstop(0)
